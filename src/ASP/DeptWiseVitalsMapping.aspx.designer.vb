@@ -8,6 +8,7 @@ Namespace ASP
     <System.Runtime.CompilerServices.CompilerGlobalScope()>
     Public Class emr_deptwisevitalsmapping_aspx
         Inherits Global.EMR_DeptWiseVitalsMapping
+        Implements System.Web.SessionState.IRequiresSessionState
 
         Private Shared __initialized As Boolean
         Private Shared __stringResource As Object
