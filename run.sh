@@ -9,11 +9,12 @@ cd "$(dirname "$0")"
 PORT=${PORT:-8080}
 FASTCGI_PORT=${FASTCGI_PORT:-9000}
 RUN=$PWD/.run
-export PGPASSWORD=emr
+export PGPASSWORD=emr PGOPTIONS="-c client_min_messages=warning"
 
 build() {
     dotnet build src/App.vbproj -nologo -v q
     dotnet build stubs/SignIn.vbproj -nologo -v q
+    [ "$1" != test ] || dotnet build tests/Tests.vbproj -nologo -v q
 }
 
 database() {
@@ -72,12 +73,12 @@ CONF
 
 case "${1:-}" in
     start)
-        build; database; stop; trap stop EXIT; serve; wait ;;
+        build start; database; stop; trap stop EXIT; serve; wait ;;
     stop)
         stop ;;
     test)
-        build; database; stop; trap stop EXIT; serve
-        SITE_URL="http://127.0.0.1:$PORT" dotnet test tests/Tests.vbproj -nologo ;;
+        build test; database; stop; trap stop EXIT; serve
+        SITE_URL="http://127.0.0.1:$PORT" SITE_DIR="$PWD/src" dotnet test tests/Tests.vbproj -nologo --no-build ;;
     *)
         echo "usage: ./run.sh start|stop|test" >&2; exit 2 ;;
 esac
