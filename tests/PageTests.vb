@@ -63,6 +63,11 @@ Public Class PageTests
         Assert.Equal("Respiration|1|3|Y|N", rows(0))
         Assert.Equal("Temperature|28|30|Y|Y", rows(27))
         Assert.Equal("Pulse|29|31|N|N", rows(28))
+
+        ' A saved row whose boxes are both cleared is no longer saved.
+        _page.PostBack("btnSave", Change("rptDeptVitMap$ctl01$chkActiveOp", Nothing))
+        Assert.Equal(27, Db.Saved(Dept).Count)
+        Assert.Equal("Blood Pressure|4|Y|Y", Db.Saved(Dept)(0))
     End Sub
 
     <Fact>
