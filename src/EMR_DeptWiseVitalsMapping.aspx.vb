@@ -44,13 +44,17 @@ Partial Class EMR_DeptWiseVitalsMapping
             ddlDepartment.Items.Insert(0, "--Select--")
             FillAllDepartment = True
         Catch ex As Exception
+            _genFun.RunScript(Me, "ShowError('Error','Failed To Load Data ');", True)
+            _genFun.AddToLogFile("Method : " + System.Reflection.MethodBase.GetCurrentMethod.Name +
+                               " , Exception: " + ex.Message + " Exception Path : " +
+                                   HttpContext.Current.Request.RawUrl, ex, "", "")
             FillAllDepartment = False
             Exit Function
         End Try
     End Function
 
     ''' <summary>
-    ''' Returns False on any error, leaving the grid as it was.
+    ''' On any error, shows and logs it, goes back to "--Select--" with an empty grid and returns False.
     ''' </summary>
     Private Function FillDeptVitalsMapping() As Boolean
         Dim _vitalsBLL As New VitalsBLL
@@ -167,6 +171,13 @@ Partial Class EMR_DeptWiseVitalsMapping
             End With
             FillDeptVitalsMapping = True
         Catch ex As Exception
+            ddlDepartment.SelectedIndex = 0
+            rptDeptVitMap.DataSource = Nothing
+            rptDeptVitMap.DataBind()
+            _genFun.RunScript(Me, "ShowError('Error','Failed To Load Data ');", True)
+            _genFun.AddToLogFile("Method : " + System.Reflection.MethodBase.GetCurrentMethod.Name +
+                               " , Exception: " + ex.Message + " Exception Path : " +
+                                   HttpContext.Current.Request.RawUrl, ex, "", "")
             FillDeptVitalsMapping = False
             Exit Function
         End Try

@@ -41,6 +41,15 @@ Public Class PageTests
 
         _page.PostBack("ddlDepartment", Change("ddlDepartment", "--Select--"))
         Assert.Empty(_page.GridRows())
+
+        ' A load that fails shows it and goes back to "--Select--", so no other department's rows stay to be saved.
+        Db.Seed(Dept, "SPO2|2147483647|Y|Y")
+        _page.PostBack("ddlDepartment", Change("ddlDepartment", "GMED"))
+        _page.PostBack("ddlDepartment", Change("ddlDepartment", Dept))
+        Assert.Contains("ShowError('Error','Failed To Load Data ');", _page.Scripts)
+        Assert.Empty(_page.GridRows())
+        _page.PostBack("btnSave")
+        Assert.Equal({"SPO2|2147483647|Y|Y"}, Db.Saved(Dept))
     End Sub
 
     <Fact>
