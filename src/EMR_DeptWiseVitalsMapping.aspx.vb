@@ -185,7 +185,7 @@ Partial Class EMR_DeptWiseVitalsMapping
 
     Protected Sub btnSave_ServerClick(sender As Object, e As EventArgs) Handles btnSave.ServerClick
         Dim lstVitalsDto As New List(Of VitalsDto)
-        Dim lstVitalsBLL As New VitalsBLL
+        Dim _vitalsBLL As New VitalsBLL
         Try
             If ddlDepartment.SelectedValue.Trim = "--Select--" Then
                 _genFun.RunScript(Me, "ShowError('Warning','Select a Valid Department ');", True)
@@ -234,7 +234,7 @@ Partial Class EMR_DeptWiseVitalsMapping
             End With
 
 
-            If lstVitalsBLL.SaveDeptVitalsmapping(lstVitalsDto, deptCode) Then
+            If _vitalsBLL.SaveDeptVitalsmapping(lstVitalsDto, deptCode) Then
                 _genFun.RunScript(Me, "ShowError('Info','Data Saved Successfully ');", True)
                 ' Reloads so the grid shows the stored orders and flags after a save.
                 Call FillDeptVitalsMapping()
