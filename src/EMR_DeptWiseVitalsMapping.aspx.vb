@@ -234,7 +234,7 @@ Partial Class EMR_DeptWiseVitalsMapping
             End With
 
 
-            If _vitalsBLL.SaveDeptVitalsmapping(lstVitalsDto, deptCode) Then
+            If _vitalsBLL.SaveDeptVitalsMapping(lstVitalsDto, deptCode) Then
                 _genFun.RunScript(Me, "ShowError('Info','Data Saved Successfully ');", True)
                 ' Reloads so the grid shows the stored orders and flags after a save.
                 Call FillDeptVitalsMapping()

@@ -16,12 +16,12 @@ Public Class VitalsBLLTests
     End Sub
 
     <Fact>
-    Public Sub SaveDeptVitalsmapping_RefusedByTheDatabase_LeavesTheSavedRows()
+    Public Sub SaveDeptVitalsMapping_RefusedByTheDatabase_LeavesTheSavedRows()
         Db.Seed(Dept, "Pulse|2|Y|N")
         Dim lstVitalsDto As New List(Of VitalsDto) From {
             New VitalsDto With {.DvcType = "SPO2", .DvnOrder = "1", .DvcOpActive = "Y", .DvcIpActive = "Y"},
             New VitalsDto With {.DvcType = "Weight", .DvnOrder = "x", .DvcOpActive = "Y", .DvcIpActive = "Y"}}
-        Assert.ThrowsAny(Of Exception)(Function() New VitalsBLL().SaveDeptVitalsmapping(lstVitalsDto, Dept))
+        Assert.ThrowsAny(Of Exception)(Function() New VitalsBLL().SaveDeptVitalsMapping(lstVitalsDto, Dept))
         Assert.Equal({"Pulse|2|Y|N"}, Db.Saved(Dept))
     End Sub
 End Class

@@ -29,7 +29,7 @@ Namespace Cylaza.Mediware.CAS.Core
         ''' Replaces the department's saved mapping with the list, in one transaction. When the database
         ''' refuses, nothing is changed and the exception goes on to the caller.
         ''' </summary>
-        Public Function SaveDeptVitalsmapping(ByVal lstVitalsDto As List(Of VitalsDto), ByVal strDeptCode As String) As Boolean
+        Public Function SaveDeptVitalsMapping(ByVal lstVitalsDto As List(Of VitalsDto), ByVal strDeptCode As String) As Boolean
             Using con As New NpgsqlConnection(ConfigurationManager.ConnectionStrings("EMR").ConnectionString)
                 con.Open()
                 Dim trans As NpgsqlTransaction = con.BeginTransaction()
@@ -48,7 +48,7 @@ Namespace Cylaza.Mediware.CAS.Core
                         cmd.ExecuteNonQuery()
                     Next
                     trans.Commit()
-                    SaveDeptVitalsmapping = True
+                    SaveDeptVitalsMapping = True
                 Catch ex As Exception
                     trans.Rollback()
                     Throw
